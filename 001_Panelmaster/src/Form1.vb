@@ -8,7 +8,7 @@ Imports System.IO
 ''' array indexed from 1, rewrite slots in place (sometimes with embedded line breaks), then
 ''' overwrite the file. All helpers work on путь_к_panel, so a row must be selected first.
 ''' </summary>
-Public Class Form1
+Partial Public Class Form1
 
     'мои переменные
     Dim Crewfolder As String = Environment.GetEnvironmentVariable("appdata") & "\THROTTLEINDICATOR"
@@ -366,10 +366,10 @@ Public Class Form1
                 If ListView2.Items(J).SubItems(1).Text = "Индикатор РУД" Then номер_панели_Индикатор = J
                 количество_панелей = J
             Next
-            ' Here the end-of-list branch is used when the indicator is in either of the last two
-            ' rows. With five rows (last index 4), indexes 3 and 4 qualify; 4 also equals
-            ' количество_панелей, which selects that branch inside добавление_панели anyway.
-            If номер_панели_Индикатор > количество_панелей - 2 Then обе_панели_внизу = True 'устаноались две панели, если встаем в последний
+            ' As on add, the end-of-list branch is used only when the indicator is the last row:
+            ' that branch does not renumber the list lines after it, so a row above the last must
+            ' take the middle branch.
+            If номер_панели_Индикатор > количество_панелей - 1 Then обе_панели_внизу = True 'устаноались две панели, если встаем в последний
             If RadioWithoutreverse.Checked Then
                 добавление_панели(номер_панели_Индикатор, "Индикатор РУД", "ident = 1028" & vbNewLine & "size_mm=80,190" & vbNewLine & "Visible = 1" & vbNewLine & "window_size=0.06,0.26" & vbNewLine & "window_pos=0.93,0.13" & vbNewLine & "alpha_blend=0.6" & vbNewLine & "gauge00=THROTTLEINDICATOR!Withoutreverse,0,0,0,0")
             ElseIf RadioFA18.Checked Then

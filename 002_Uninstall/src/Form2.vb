@@ -7,7 +7,7 @@
 ''' and write the file back in code page 1251. Install_folder and simroot are shared by every step,
 ''' so the settings file must be read before any panel file is touched.
 ''' </summary>
-Public Class Form2
+Partial Public Class Form2
     ''' <summary>
     ''' Record 1 of throttlevariable.ini; the installed files and the folder removed by the batch
     ''' script both come from it.
