@@ -122,18 +122,22 @@ Public Class PanelmasterTests
         Assert.Equal("Установлен", Строка_самолета("C172").SubItems(2).Text)
     End Sub
 
+    ' Second to last: the end-of-list branch of добавление_панели would leave FMC's list line
+    ' unnumbered, so this row takes the middle branch.
     <Fact>
     Public Sub Перемещение_и_сохранение_переносят_блок()
         Форма.Show()
         Выбрать("B737_800")
         Панели().Items(1).Selected = True
         Нажать("Button4")
-        Assert.Equal({"Main Panel", "Overhead", "Индикатор РУД", "Pedestal", "FMC"}, Названия_панелей())
+        Нажать("Button4")
+        Assert.Equal({"Main Panel", "Overhead", "Pedestal", "Индикатор РУД", "FMC"}, Названия_панелей())
         Нажать("Button1")
-        Assert.Equal({"[Window Titles]", "Window00=Main Panel", "Window01=Overhead", "Window02=Индикатор РУД", "Window03=Pedestal", "Window04=FMC",
+        Assert.Equal({"[Window Titles]", "Window00=Main Panel", "Window01=Overhead", "Window02=Pedestal", "Window03=Индикатор РУД", "Window04=FMC",
                       "[Window00]", "[Window01]", "[Window02]", "[Window03]", "[Window04]", "[Vcockpit01]", "[Default View]"}, Окна(Cfg("B737_800")))
         Assert.Equal("size_mm=512,512", Следующая_строка("B737_800", "[Window01]"))
-        Assert.Equal("ident = 1028", Следующая_строка("B737_800", "[Window02]"))
+        Assert.Equal("ident = 1028", Следующая_строка("B737_800", "[Window03]"))
+        Assert.Equal("size_mm=300,400", Следующая_строка("B737_800", "[Window04]"))
         Assert.Contains("gauge01=THROTTLEINDICATOR!ontop,2,2,2,2", Строки(Cfg("B737_800")))
     End Sub
 
@@ -149,23 +153,19 @@ Public Class PanelmasterTests
         Assert.Equal("", Строка_самолета("B737_800").SubItems(2).Text)
     End Sub
 
-    ' The end-of-list branch of добавление_панели serves only a last row; a row above it takes the
-    ' middle branch, which renumbers the list lines that follow.
-    <Theory>
-    <InlineData(3, "Main Panel|Overhead|Pedestal|FMC|Индикатор РУД")>
-    <InlineData(2, "Main Panel|Overhead|Pedestal|Индикатор РУД|FMC")>
-    Public Sub Перемещение_вниз_списка_нумерует_окна_подряд(ByVal Нажатий As Integer, ByVal Порядок As String)
+    <Fact>
+    Public Sub Перемещение_в_конец_списка_ставит_блок_последним()
         Форма.Show()
         Выбрать("B737_800")
         Панели().Items(1).Selected = True
-        For N As Integer = 1 To Нажатий
+        For N As Integer = 1 To 3
             Нажать("Button4")
         Next
         Нажать("Button1")
-        Dim Названия As String() = Порядок.Split("|"c)
-        Assert.Equal(Названия.Select(Function(s, N) "Window0" & N & "=" & s), Окна(Cfg("B737_800")).Where(Function(s) s.StartsWith("Window")))
-        Assert.Equal({"[Window00]", "[Window01]", "[Window02]", "[Window03]", "[Window04]"}, Окна(Cfg("B737_800")).Where(Function(s) s.StartsWith("[Window0")))
-        Assert.Equal("ident = 1028", Следующая_строка("B737_800", "[Window0" & Array.IndexOf(Названия, "Индикатор РУД") & "]"))
+        Assert.Equal({"[Window Titles]", "Window00=Main Panel", "Window01=Overhead", "Window02=Pedestal", "Window03=FMC", "Window04=Индикатор РУД",
+                      "[Window00]", "[Window01]", "[Window02]", "[Window03]", "[Window04]", "[Vcockpit01]", "[Default View]"}, Окна(Cfg("B737_800")))
+        Assert.Equal("size_mm=300,400", Следующая_строка("B737_800", "[Window03]"))
+        Assert.Equal("ident = 1028", Следующая_строка("B737_800", "[Window04]"))
     End Sub
 
     <Fact>
