@@ -22,13 +22,13 @@ Module Симулятор
 
     ''' <summary>Runs Действие, closes each message box it opens with Ответ and returns their count.</summary>
     Public Function Ответить(ByVal Ответ As DialogResult, ByVal Действие As Action) As Integer
-        Dim Ответов As Integer = 0
+        Dim Отвеченные As New HashSet(Of Form)
         Dim Таймер As New Timer With {.Interval = 200}
         AddHandler Таймер.Tick, Sub()
                                     For Each Окно As Form In Application.OpenForms.Cast(Of Form)().ToArray()
                                         If Окно.GetType().Name = "MessageBoxForm" Then
                                             Окно.DialogResult = Ответ
-                                            Ответов += 1
+                                            Отвеченные.Add(Окно)
                                         End If
                                     Next
                                 End Sub
@@ -38,7 +38,7 @@ Module Симулятор
         Finally
             Таймер.Dispose()
         End Try
-        Return Ответов
+        Return Отвеченные.Count
     End Function
 
     Public Function Строки(ByVal Путь As String) As String()
