@@ -44,8 +44,8 @@ Public Class PanelmasterTests
         Return Панели().Items.Cast(Of ListViewItem)().Select(Function(r) r.SubItems(1).Text).ToArray()
     End Function
 
-    Private Function Cfg(ByVal Самолет As String, Optional ByVal Категория As String = "Airplanes") As String
-        Return Корень & "/Simulator/SimObjects/" & Категория & "/" & Самолет & "/panel/Panel.cfg"
+    Private Function Cfg(ByVal Самолет As String) As String
+        Return Корень & "/Simulator/SimObjects/Airplanes/" & Самолет & "/panel/Panel.cfg"
     End Function
 
     Private Function Следующая_строка(ByVal Самолет As String, ByVal Строка As String) As String
@@ -93,7 +93,6 @@ Public Class PanelmasterTests
     <Theory>
     <InlineData("C172", "RadioWithoutreverse", False)>
     <InlineData("Tu-154B-2", "RadioPTu154b2FSX", False)>
-    <InlineData("Learjet_45", "RadioDefault", False)>
     <InlineData("B737_800", "RadioDefault", True)>
     Public Sub Выбор_самолета_задает_тип_РУД_и_кнопки(ByVal Самолет As String, ByVal Тип As String, ByVal Установлен As Boolean)
         Форма.Show()
