@@ -53,6 +53,24 @@ Public Class PanelmasterTests
         Return Все(Array.IndexOf(Все, Строка) + 1)
     End Function
 
+    ''' <summary>Opens the form, picks the aircraft, adds the indicator and saves.</summary>
+    Private Sub Добавить(ByVal Самолет As String)
+        Форма.Show()
+        Выбрать(Самолет)
+        Нажать("Button5")
+        Нажать("Button1")
+    End Sub
+
+    ''' <summary>Opens the form on B737_800 and moves its indicator down Нажатий rows.</summary>
+    Private Sub Переместить_вниз(ByVal Нажатий As Integer)
+        Форма.Show()
+        Выбрать("B737_800")
+        Панели().Items(1).Selected = True
+        For N As Integer = 1 To Нажатий
+            Нажать("Button4")
+        Next
+    End Sub
+
     <Fact>
     Public Sub Запуск_перечисляет_самолеты_и_отмечает_установленный()
         Форма.Show()
@@ -125,11 +143,7 @@ Public Class PanelmasterTests
     ' unnumbered, so this row takes the middle branch.
     <Fact>
     Public Sub Перемещение_и_сохранение_переносят_блок()
-        Форма.Show()
-        Выбрать("B737_800")
-        Панели().Items(1).Selected = True
-        Нажать("Button4")
-        Нажать("Button4")
+        Переместить_вниз(2)
         Assert.Equal({"Main Panel", "Overhead", "Pedestal", "Индикатор РУД", "FMC"}, Названия_панелей())
         Нажать("Button1")
         Assert.Equal({"[Window Titles]", "Window00=Main Panel", "Window01=Overhead", "Window02=Pedestal", "Window03=Индикатор РУД", "Window04=FMC",
@@ -154,12 +168,7 @@ Public Class PanelmasterTests
 
     <Fact>
     Public Sub Перемещение_в_конец_списка_ставит_блок_последним()
-        Форма.Show()
-        Выбрать("B737_800")
-        Панели().Items(1).Selected = True
-        For N As Integer = 1 To 3
-            Нажать("Button4")
-        Next
+        Переместить_вниз(3)
         Нажать("Button1")
         Assert.Equal({"[Window Titles]", "Window00=Main Panel", "Window01=Overhead", "Window02=Pedestal", "Window03=FMC", "Window04=Индикатор РУД",
                       "[Window00]", "[Window01]", "[Window02]", "[Window03]", "[Window04]", "[Vcockpit01]", "[Default View]"}, Окна(Cfg("B737_800")))
@@ -170,10 +179,7 @@ Public Class PanelmasterTests
     <Fact>
     Public Sub Добавление_к_пяти_окнам_ставит_панель_последней()
         Записать_cfg(Cfg("C172"), {"P0", "P1", "P2", "P3", "P4"}, 1)
-        Форма.Show()
-        Выбрать("C172")
-        Нажать("Button5")
-        Нажать("Button1")
+        Добавить("C172")
         Assert.Equal({"[Window Titles]", "Window00=P0", "Window01=P1", "Window02=P2", "Window03=P3", "Window04=P4", "Window05=Индикатор РУД",
                       "[Window00]", "[Window01]", "[Window02]", "[Window03]", "[Window04]", "[Window05]", "[Vcockpit01]", "[Default View]"}, Окна(Cfg("C172")))
         Assert.Equal("ident = 1028", Следующая_строка("C172", "[Window05]"))
@@ -185,10 +191,7 @@ Public Class PanelmasterTests
     <InlineData(101, 0)>
     Public Sub Гауга_ontop_встает_за_последней_гаугой(ByVal Гауг As Integer, ByVal Пустых As Integer)
         Записать_cfg(Cfg("C172"), {"P0"}, Гауг, Пустых)
-        Форма.Show()
-        Выбрать("C172")
-        Нажать("Button5")
-        Нажать("Button1")
+        Добавить("C172")
         Dim Все As String() = Строки(Cfg("C172"))
         Dim Кабина As Integer = Array.IndexOf(Все, "[Vcockpit01]")
         For N As Integer = 0 To Гауг - 1
@@ -211,10 +214,7 @@ Public Class PanelmasterTests
     <InlineData("Tu-154B-2", "[Window00]", "gauge01=Tu154!KUS, 200,100,90,90", "gauge02")>
     <InlineData("Learjet_45", "[VCockpit01]", "gauge00=Lear45!VC_Clock, 0,0,64,64", "gauge01")>
     Public Sub Гауга_ontop_встает_в_кабину_самолета(ByVal Самолет As String, ByVal Секция As String, ByVal Последняя As String, ByVal Номер As String)
-        Форма.Show()
-        Выбрать(Самолет)
-        Нажать("Button5")
-        Нажать("Button1")
+        Добавить(Самолет)
         Dim Все As String() = Строки(Cfg(Самолет))
         Assert.Equal(Номер & "=THROTTLEINDICATOR!ontop,2,2,2,2", Следующая_строка(Самолет, Последняя))
         Assert.True(Array.LastIndexOf(Все, Секция) < Array.IndexOf(Все, Последняя))
