@@ -71,10 +71,15 @@ Public Class PanelmasterTests
         Next
     End Sub
 
+    ' A panel folder without Panel.cfg is not listed, whichever folders come before it.
     <Fact>
     Public Sub Запуск_перечисляет_самолеты_и_отмечает_установленный()
+        Dim Папка As String = IO.Path.GetDirectoryName(Cfg("C172"))
+        IO.Directory.CreateDirectory(Папка & ".empty")
+        IO.Directory.CreateDirectory(Папка & ".vfr")
+        IO.File.Copy(Cfg("C172"), Папка & ".vfr/Panel.cfg")
         Форма.Show()
-        Assert.Equal({"B737_800", "C172", "Learjet_45", "Tu-154B-2"}, Самолеты().Items.Cast(Of ListViewItem)().Select(Function(r) r.SubItems(1).Text.TrimStart("/"c)).OrderBy(Function(s) s, StringComparer.Ordinal))
+        Assert.Equal({"B737_800", "C172", "C172 (vfr)", "Learjet_45", "Tu-154B-2"}, Самолеты().Items.Cast(Of ListViewItem)().Select(Function(r) r.SubItems(1).Text.TrimStart("/"c)).OrderBy(Function(s) s, StringComparer.Ordinal))
         Assert.Equal("Установлен", Строка_самолета("B737_800").SubItems(2).Text)
         Assert.Equal(0, Строка_самолета("B737_800").ImageIndex)
         Assert.Equal("", Строка_самолета("C172").SubItems(2).Text)
@@ -121,8 +126,10 @@ Public Class PanelmasterTests
         Assert.Equal(Установлен, Элемент(Of GroupBox)("GroupBox1").Enabled)
     End Sub
 
+    ' Panel.cfg files over 1500 lines are read whole, here and on removal.
     <Fact>
     Public Sub Добавление_и_сохранение_пишут_Panel_cfg()
+        IO.File.AppendAllLines(Cfg("C172"), Enumerable.Repeat("//", 1500), Win1251)
         Dim Исходный As String() = Строки(Cfg("C172"))
         Форма.Show()
         Выбрать("C172")
@@ -140,9 +147,19 @@ Public Class PanelmasterTests
     End Sub
 
     ' Second to last: the end-of-list branch of добавление_панели would leave FMC's list line
-    ' unnumbered, so this row takes the middle branch.
-    <Fact>
-    Public Sub Перемещение_и_сохранение_переносят_блок()
+    ' unnumbered, so this row takes the middle branch. Add pressed on another aircraft first
+    ' leaves neither Save enabled nor an add for this one's save.
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub Перемещение_и_сохранение_переносят_блок(ByVal Добавить_у_другого As Boolean)
+        If Добавить_у_другого Then
+            Форма.Show()
+            Выбрать("C172")
+            Нажать("Button5")
+            Выбрать("B737_800")
+            Assert.False(Элемент(Of Button)("Button1").Enabled)
+        End If
         Переместить_вниз(2)
         Assert.Equal({"Main Panel", "Overhead", "Pedestal", "Индикатор РУД", "FMC"}, Названия_панелей())
         Нажать("Button1")
@@ -151,11 +168,13 @@ Public Class PanelmasterTests
         Assert.Equal("size_mm=512,512", Следующая_строка("B737_800", "[Window01]"))
         Assert.Equal("ident = 1028", Следующая_строка("B737_800", "[Window03]"))
         Assert.Equal("size_mm=300,400", Следующая_строка("B737_800", "[Window04]"))
+        Assert.Single(Строки(Cfg("B737_800")), Function(s) s.Contains("!ontop"))
         Assert.Contains("gauge01=THROTTLEINDICATOR!ontop,2,2,2,2", Строки(Cfg("B737_800")))
     End Sub
 
     <Fact>
     Public Sub Удаление_убирает_панель_и_гаугу()
+        IO.File.AppendAllLines(Cfg("B737_800"), Enumerable.Repeat("//", 1500), Win1251)
         Форма.Show()
         Выбрать("B737_800")
         Нажать("Button2")
@@ -164,6 +183,17 @@ Public Class PanelmasterTests
         Assert.DoesNotContain(Строки(Cfg("B737_800")), Function(s) s.Contains("THROTTLEINDICATOR"))
         Assert.Equal("gauge01=B737!VC_Compass, 64,0,64,64", Следующая_строка("B737_800", "gauge00=B737!VC_Clock, 0,0,64,64"))
         Assert.Equal("", Строка_самолета("B737_800").SubItems(2).Text)
+    End Sub
+
+    ' With one panel the indicator added at index 1 can rise no higher.
+    <Fact>
+    Public Sub Вверх_у_единственной_панели_не_двигает_индикатор()
+        Записать_cfg(Cfg("C172"), {"P0"}, 1)
+        Форма.Show()
+        Выбрать("C172")
+        Нажать("Button5")
+        Нажать("Button3")
+        Assert.Equal({"P0", "Индикатор РУД"}, Названия_панелей())
     End Sub
 
     <Fact>
@@ -198,6 +228,20 @@ Public Class PanelmasterTests
             Assert.Equal("gauge" & N.ToString("00") & "=X!G" & N & ", 0,0,1,1", Все(Кабина + 1 + N))
         Next
         Assert.Equal("gauge" & Гауг.ToString("00") & "=THROTTLEINDICATOR!ontop,2,2,2,2", Все(Кабина + 1 + Гауг))
+    End Sub
+
+    ' Sections with no blank line between them keep every header; gauges that end the file send
+    ' the ontop gauge to [Window00].
+    <Theory>
+    <InlineData(False, "gauge01=X!G1, 0,0,1,1", "gauge02")>
+    <InlineData(True, "gauge00=X!P0, 0,0,1,1", "gauge01")>
+    Public Sub Добавление_сохраняет_заголовки_за_гаугами(ByVal Кабина_в_конце As Boolean, ByVal Последняя As String, ByVal Номер As String)
+        Записать_cfg(Cfg("C172"), {"P0"}, 2)
+        Dim Исходный As String() = Строки(Cfg("C172"))
+        IO.File.WriteAllLines(Cfg("C172"), If(Кабина_в_конце, Исходный.Take(Исходный.Length - 2), Исходный.Where(Function(s) s <> "")), Win1251)
+        Добавить("C172")
+        Assert.Equal({"[Window Titles]", "Window00=P0", "Window01=Индикатор РУД", "[Window00]", "[Window01]", "[Vcockpit01]"}.Concat(If(Кабина_в_конце, {}, {"[Default View]"})), Окна(Cfg("C172")))
+        Assert.Equal(Номер & "=THROTTLEINDICATOR!ontop,2,2,2,2", Следующая_строка("C172", Последняя))
     End Sub
 
     <Fact>

@@ -32,8 +32,10 @@ Public Class UninstallTests
         Return Корень & "/Simulator/SimObjects/" & Категория & "/" & Самолет & "/panel/Panel.cfg"
     End Function
 
+    ' A Panel.cfg over 1500 lines is cleaned like any other, and the aircraft after it too.
     <Fact>
     Public Sub Удаление_убирает_индикатор_и_файлы_продукта()
+        IO.File.AppendAllLines(Cfg("Airplanes", "C172"), Enumerable.Repeat("//", 1500), Win1251)
         Dim C172 As String() = Строки(Cfg("Airplanes", "C172"))
         Удалить()
         Assert.Equal({"[Window Titles]", "Window00=Main Panel", "Window01=Overhead", "Window02=Pedestal", "Window03=FMC",

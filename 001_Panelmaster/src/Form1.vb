@@ -4,9 +4,10 @@ Imports System.IO
 ''' Form1 drives the whole tool. Form1_Load reads the simulator root, and список_самолетов fills
 ''' ListView1 with every aircraft panel folder. Selecting a row loads that folder's window list into
 ''' ListView2 through создание_списка, and the buttons add, move or remove the "Индикатор РУД" row.
-''' Every Panel.cfg edit follows one pattern: read all lines in code page 1251 into a 1500-slot
-''' array indexed from 1, rewrite slots in place (sometimes with embedded line breaks), then
-''' overwrite the file. All helpers work on путь_к_panel, so a row must be selected first.
+''' Every Panel.cfg edit follows one pattern: read all lines in code page 1251 into an array with
+''' a slot for each line, indexed from 1, rewrite slots in place (sometimes with embedded line
+''' breaks), then overwrite the file. All helpers work on путь_к_panel, so a row must be selected
+''' first.
 ''' </summary>
 Partial Public Class Form1
 
@@ -31,8 +32,9 @@ Partial Public Class Form1
     ''' </summary>
     Dim путь_к_panel As String 'к файлу panel.cfg в папке выделенного самолета
     ''' <summary>
-    ''' True only between pressing the add button and saving. While it is set, Кнопка_Сохранить
-    ''' takes the add path (new panel plus the ontop gauge) instead of the reposition path.
+    ''' True only between pressing the add button and saving or selecting a row. While it is set,
+    ''' Кнопка_Сохранить takes the add path (new panel plus the ontop gauge) instead of the
+    ''' reposition path.
     ''' </summary>
     Dim Добавить_Экипаж As Boolean 'отмечаем этой переменной, чтобы понять куда сохранять файл
     ''' <summary>
@@ -100,6 +102,9 @@ Partial Public Class Form1
 
             путь_к_panel = Путь(I) 'запоминаем путь к самолету
             создание_списка(путь_к_panel) 'выводим список панелей выбранного самолета
+            ' ListView2 now shows the file as it is, so an add or move not yet saved is dropped.
+            Добавить_Экипаж = False
+            Button1.Enabled = False
 
             ' The third column reads "Установлен" only when список_самолетов found the ontop gauge
             ' in this Panel.cfg. In that case moving and removing are enabled and adding is not;
@@ -243,8 +248,9 @@ Partial Public Class Form1
         End If
         ' Only the name column is swapped. The number and Shift+N columns stay with the position,
         ' so they describe the new order without a rebuild. If the chosen row is not the
-        ' indicator, nothing moves and the indicator row is selected so the next click acts on it.
-        If ListView2.Items(J).SubItems(1).Text = "Индикатор РУД" Then
+        ' indicator, or lies past the end of a two-row list, nothing moves and the indicator row is
+        ' selected so the next click acts on it.
+        If J < ListView2.Items.Count AndAlso ListView2.Items(J).SubItems(1).Text = "Индикатор РУД" Then
             Temp = ListView2.Items(J - 1).SubItems(1).Text
             ListView2.Items(J - 1).SubItems(1).Text = ListView2.Items(J).SubItems(1).Text
             ListView2.Items(J).SubItems(1).Text = Temp
@@ -407,13 +413,12 @@ Partial Public Class Form1
                 ListView1.Items(0).Remove()
             End While
             For Each Самолет In Директ
-                ' Starts at 1 and is shared by all panel folders of this aircraft, so a later
-                ' folder's total includes the earlier folders' lines.
-                Dim количество_строк_в_Panel_CFG As Integer = 1
                 ' Aircraft folders whose path contains any of these four names are never listed.
                 If InStr(Самолет, "BOB") Or InStr(Самолет, "DG808S") Or InStr(Самолет, "DH_Dash8_100") Or InStr(Самолет, "PA28_180") Then Continue For
                 Dim Директ_along As String() = IO.Directory.GetDirectories(Самолет) 'Получаем массив из пути самолета
                 For Each s2 In Директ_along ' проверяем самолет на наличие кокпит панели в наличие, номер в списке пункт №...
+                    ' Starts at 1 for each panel folder, so a folder without Panel.cfg stays at 1.
+                    Dim количество_строк_в_Panel_CFG As Integer = 1
                     ' Folders whose path contains "Panel_" are skipped. Of the rest, only those
                     ' containing "Panel", "panel" or "PANEL" are examined, so a panel folder named
                     ' any other way is not listed. The test runs on the full path, not only the
@@ -544,9 +549,8 @@ Partial Public Class Form1
         ' Removes one panel in a single pass over Panel.cfg. It drops the "=название_панели" list
         ' line and renumbers later list lines down by one. It removes the строк_в_блоке lines
         ' ending with последняя_строка_блока and lowers every later [WindowNN] header by one. A
-        ' line is dropped by stepping строка back so the next read overwrites its slot. Files
-        ' longer than 1500 lines do not fit the array.
-        Dim WindowN(1500) As String
+        ' line is dropped by stepping строка back so the next read overwrites its slot.
+        Dim WindowN(IO.File.ReadAllLines(путь_к_panel & "\Panel.cfg", System.Text.Encoding.GetEncoding(1251)).Length) As String
         Dim строка As Integer
         Dim Найденный_блок_панели As Boolean
         Dim file_reader As System.IO.StreamReader 'создаем "читателя"
@@ -641,7 +645,7 @@ Partial Public Class Form1
         ' end of the list the new items follow panel NN − 1; otherwise they go in front of the
         ' current panel NN, which becomes NN + 1. Inserted text sits in one array slot with
         ' embedded line breaks and becomes separate lines only when written.
-        Dim WindowN(1500) As String
+        Dim WindowN(IO.File.ReadAllLines(путь_к_panel & "\Panel.cfg", System.Text.Encoding.GetEncoding(1251)).Length) As String
         Dim file_reader As System.IO.StreamReader 'создаем "читателя"
         Dim Win1251 As System.Text.Encoding = System.Text.Encoding.GetEncoding(1251)
         Dim Файл_с_добавляемым_блоком As System.IO.StreamWriter 'новый файл писатель ниже без блока Индикатора РУД
@@ -682,11 +686,10 @@ Partial Public Class Form1
                         строка = строка 'Pass
                     ElseIf WindowN(строка).StartsWith("//") Then  'пропускаем комментированные строки при поиске гаугей
                     Else
-                        ' The first line after that run that is neither a gauge nor a comment is
-                        ' replaced, and its own text is not kept. In its place go three line
-                        ' breaks, the new header and the block, so the new section follows the
-                        ' last gauge of the previous window.
-                        WindowN(строка) = vbNewLine & vbNewLine & vbNewLine & "[Window" & Номер_под_панели & "]" & vbNewLine & содержимое_блока & vbNewLine 'добаляем после последней строки блока панели новую строку
+                        ' In front of the first line after that run that is neither a gauge nor a
+                        ' comment go three line breaks, the new header and the block, so the new
+                        ' section follows the last gauge of the previous window.
+                        WindowN(строка) = vbNewLine & vbNewLine & vbNewLine & "[Window" & Номер_под_панели & "]" & vbNewLine & содержимое_блока & vbNewLine & WindowN(строка) 'добаляем после последней строки блока панели новую строку
                         найденный_блок_панели = False 'чтобы не добавить строку еще раз
                         Первая_буква_W = False 'обнуляем для перестраховки
                         Найден_номер = True
@@ -802,7 +805,7 @@ Partial Public Class Form1
     Sub Удаление_гауги(искомая_фраза As String)
         ' Removes the gauge line containing искомая_фраза and renumbers the gauges after it in the
         ' same run down by one. Gauge numbers may have two or three digits.
-        Dim WindowN(1500) As String
+        Dim WindowN(IO.File.ReadAllLines(путь_к_panel & "\Panel.cfg", System.Text.Encoding.GetEncoding(1251)).Length) As String
         Dim строка As Integer
         Dim file_reader As System.IO.StreamReader 'создаем "читателя"
         Dim Win1251 As System.Text.Encoding = System.Text.Encoding.GetEncoding(1251)
@@ -864,7 +867,7 @@ Partial Public Class Form1
     Sub Удаление_мешающих_пустых_строк()
         ' Removes blank lines between consecutively numbered gauges, so the helpers that look for
         ' the end of a gauge run do not stop at them.
-        Dim WindowN(1500) As String
+        Dim WindowN(IO.File.ReadAllLines(путь_к_panel & "\Panel.cfg", System.Text.Encoding.GetEncoding(1251)).Length) As String
         Dim строка As Integer
         Dim file_reader As System.IO.StreamReader 'создаем "читателя"
         Dim Win1251 As System.Text.Encoding = System.Text.Encoding.GetEncoding(1251)
@@ -908,7 +911,7 @@ Partial Public Class Form1
     Sub Ищем_разрыв_в_списке_окон()
         ' Fills a one-number gap in the WindowNN list with an empty placeholder before ListView2
         ' is built from the list.
-        Dim WindowN(1500) As String
+        Dim WindowN(IO.File.ReadAllLines(путь_к_panel & "\Panel.cfg", System.Text.Encoding.GetEncoding(1251)).Length) As String
         Dim строка As Integer
         Dim file_reader As System.IO.StreamReader 'создаем "читателя"
         Dim Win1251 As System.Text.Encoding = System.Text.Encoding.GetEncoding(1251)
@@ -955,7 +958,7 @@ Partial Public Class Form1
         ' Adds "gaugeNN=добавляемая_строка" after the last gauge of the cockpit section. That
         ' section is the first whose header starts with Vcocpit_или_Win00 or "[VCockpit01]". If no
         ' insertion happened there, a second pass over the rewritten file tries [Window00].
-        Dim WindowN(1500) As String
+        Dim WindowN(IO.File.ReadAllLines(путь_к_panel & "\Panel.cfg", System.Text.Encoding.GetEncoding(1251)).Length) As String
         Dim строка As Integer
         Dim Найденный_блок_панели, Найденный_блок_панели_Win00 As Boolean
         Dim file_reader As System.IO.StreamReader 'создаем "читателя"
@@ -988,15 +991,14 @@ Partial Public Class Form1
                 Else
                     'ниже выбираем двух-, или трех- значный номер гаужи, теперь номер их- 99
                     Dim входной_номер_гауги As String
-                    ' The first other line is replaced by the new gauge numbered one past the
-                    ' last, plus a line break; the replaced text is not kept. Example: a last
-                    ' gauge of gauge07 gives "gauge08=…".
+                    ' The new gauge, numbered one past the last, and a line break go in front of
+                    ' the first other line. Example: a last gauge of gauge07 gives "gauge08=…".
                     If номер_нижней_гауги + 1 < 10 Then
                         входной_номер_гауги = "0" & LTrim(Str(номер_нижней_гауги + 1))
                     Else
                         входной_номер_гауги = номер_нижней_гауги + 1
                     End If
-                    WindowN(строка) = "gauge" & входной_номер_гауги & "=" & добавляемая_строка & vbNewLine
+                    WindowN(строка) = "gauge" & входной_номер_гауги & "=" & добавляемая_строка & vbNewLine & WindowN(строка)
                     'вставляем нашу строку с номером гауги на единицу больше, чем позиция последней в блоке панели
                     Найденный_блок_панели_Win00 = False
                     Найденный_блок_панели = False
@@ -1016,12 +1018,15 @@ Partial Public Class Form1
         Next
         Файл_с_добавляемым_блоком.Close()
         ' Insertion happens only on a line after the gauges. A run that reaches the end of the
-        ' file, or a missing section, therefore leads to the [Window00] pass.
+        ' file, or a missing section, therefore leads to the [Window00] pass, which starts with
+        ' both section flags cleared.
         If Not Найденный_блок_гаугей_ниже Then 'Если не нашли блок гаугей ниже, то заходим в блок[Window00]
             Dim ПодчитанныйФайл_WIN00 As IO.StreamReader
             ПодчитанныйФайл_WIN00 = New System.IO.StreamReader(путь_к_panel & "\Panel.cfg", Win1251) 'открываем строку как чтение
             строка = 1
             пробел_под_номера_выше = -1
+            Найденный_блок_панели = False
+            Найденный_блок_панели_Win00 = False
             While ПодчитанныйФайл_WIN00.Peek() <> -1 'проверяем на наличие знака прекращения (-1)
                 WindowN(строка) = ПодчитанныйФайл_WIN00.ReadLine() 'считываем строку и запоминаем ее
                 If WindowN(строка).StartsWith("[Window00]") Then Найденный_блок_панели = True
@@ -1040,7 +1045,7 @@ Partial Public Class Form1
                         Else
                             входной_номер_гауги = номер_нижней_гауги + 1
                         End If
-                        WindowN(строка) = "gauge" & входной_номер_гауги & "=" & добавляемая_строка & vbNewLine
+                        WindowN(строка) = "gauge" & входной_номер_гауги & "=" & добавляемая_строка & vbNewLine & WindowN(строка)
                         'вставляем нашу строку с номером гауги на единицу больше, чем позиция последней в блоке панели
                         Найденный_блок_панели_Win00 = False
                         Найденный_блок_панели = False

@@ -3,9 +3,9 @@
 ''' the finish button is clicked. Form2_Load reads the install folder and simulator root from a
 ''' random-access settings file, then deletes files and the settings folder. It then walks the
 ''' aircraft panel folders through Очищаем_файлы_панелей. That routine calls Удаление_панели and
-''' Удаление_гауги, which each read a Panel.cfg into a 1500-slot array, drop lines, renumber entries
-''' and write the file back in code page 1251. Install_folder and simroot are shared by every step,
-''' so the settings file must be read before any panel file is touched.
+''' Удаление_гауги, which each read a Panel.cfg into an array with a slot for each line, drop lines,
+''' renumber entries and write the file back in code page 1251. Install_folder and simroot are
+''' shared by every step, so the settings file must be read before any panel file is touched.
 ''' </summary>
 Partial Public Class Form2
     ''' <summary>
@@ -162,9 +162,9 @@ Partial Public Class Form2
         Resultdelfolder = MsgBox("Будет удалена папка " & Install_folder, MsgBoxStyle.Information + MsgBoxStyle.OkCancel + MsgBoxStyle.AbortRetryIgnore, "Внимание!")
         If Resultdelfolder = MsgBoxResult.Yes Then
             counter = 0
-            ' Same rule for the program folder: with more than one subfolder under ProgFolder only
-            ' Install_folder goes, otherwise the whole ProgFolder.
-            If IO.Directory.Exists(ProgFolder) Then
+            ' Same rule for the program folder when Install_folder lies in it: with more than one
+            ' subfolder under ProgFolder only Install_folder goes, otherwise the whole ProgFolder.
+            If IO.Directory.Exists(ProgFolder) AndAlso Install_folder.StartsWith(ProgFolder & "\", StringComparison.OrdinalIgnoreCase) Then
                 For Each Dir As String In IO.Directory.GetDirectories(ProgFolder)
                     If IO.Directory.Exists(Dir) Then counter += 1
                 Next
@@ -222,9 +222,9 @@ Partial Public Class Form2
     ''' decrements every later [WindowNN] header.
     ''' </summary>
     Public Sub Удаление_панели(ByVal Путь As String, ByVal название_панели As String, ByVal последняя_строка_блока As String, ByVal строк_в_блоке As Integer)
-        ' Lines are stored from slot 1, so one file can hold at most 1500 lines; slot 0 is never
-        ' filled by a read.
-        Dim sLineArrayPanel(0 To 1500) As String
+        ' Lines are stored from slot 1, one slot for each line of the file; slot 0 is never filled
+        ' by a read.
+        Dim sLineArrayPanel(0 To System.IO.File.ReadAllLines(Путь, System.Text.Encoding.GetEncoding(1251)).Length) As String
         Dim encoding As System.Text.Encoding = System.Text.Encoding.GetEncoding(1251)
         Dim MyFile As New System.IO.StreamReader(Путь, encoding)
         Dim li As Integer
@@ -301,7 +301,7 @@ Partial Public Class Form2
     ''' </summary>
     Sub Удаление_гауги(ByVal Путь As String, ByVal искомая_фраза As String)
 
-        Dim sLineArrayPanel(0 To 1500) As String
+        Dim sLineArrayPanel(0 To System.IO.File.ReadAllLines(Путь, System.Text.Encoding.GetEncoding(1251)).Length) As String
         Dim encoding As System.Text.Encoding = System.Text.Encoding.GetEncoding(1251)
         Dim MyFile As New System.IO.StreamReader(Путь, encoding)
         Dim li As Integer
