@@ -157,9 +157,8 @@ Partial Public Class Form2
             End If
         End If
 
-        ' MsgBoxStyle.OkCancel (1) plus AbortRetryIgnore (2) add to 3, the YesNoCancel value, so
-        ' the box shows Yes, No and Cancel, and only Yes leads to deletion.
-        Resultdelfolder = MsgBox("Будет удалена папка " & Install_folder, MsgBoxStyle.Information + MsgBoxStyle.OkCancel + MsgBoxStyle.AbortRetryIgnore, "Внимание!")
+        ' The box shows Yes, No and Cancel, and only Yes leads to deletion.
+        Resultdelfolder = MsgBox("Будет удалена папка " & Install_folder, MsgBoxStyle.Information + MsgBoxStyle.YesNoCancel, "Внимание!")
         If Resultdelfolder = MsgBoxResult.Yes Then
             counter = 0
             ' Same rule for the program folder when Install_folder lies in it: with more than one
