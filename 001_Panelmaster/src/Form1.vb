@@ -480,7 +480,6 @@ Partial Public Class Form1
         ' Ищем_разрыв_в_списке_окон runs first, so the list read below already contains its
         ' placeholder lines. As a result, every selection rewrites Panel.cfg even when nothing
         ' else changes.
-        Dim прайс As String = ""
         While ListView2.Items.Count <> 0
             ListView2.Items(0).Remove()
         End While
@@ -683,7 +682,6 @@ Partial Public Class Form1
                 If Первая_буква_W And WindowN(строка).StartsWith("gauge00") Then найденный_блок_панели = True 'нашли первую gauge00
                 If найденный_блок_панели Then 'нашли Гауги в окне куда добавляем
                     If WindowN(строка).StartsWith("gauge") Then
-                        строка = строка 'Pass
                     ElseIf WindowN(строка).StartsWith("//") Then  'пропускаем комментированные строки при поиске гаугей
                     Else
                         ' In front of the first line after that run that is neither a gauge nor a
@@ -880,7 +878,7 @@ Partial Public Class Form1
             WindowN(строка) = file_reader.ReadLine() 'считываем строку и запоминаем ее
             ' A section header sets the remembered number to 500, so the first gauge of a section
             ' never counts as the successor of the previous section's last gauge.
-            If WindowN(строка).StartsWith("[") Then входной_номер_гауги = 500 Else входной_номер_гауги = входной_номер_гауги
+            If WindowN(строка).StartsWith("[") Then входной_номер_гауги = 500
             If WindowN(строка).StartsWith("gauge") Then
                 ' When the slot above is empty and this gauge's number is one more than the last,
                 ' the gauge overwrites that slot. Only the slot directly above is reused, so each
@@ -965,11 +963,9 @@ Partial Public Class Form1
         Dim Win1251 As System.Text.Encoding = System.Text.Encoding.GetEncoding(1251)
         Dim Файл_с_добавляемым_блоком As System.IO.StreamWriter
         Dim номер_нижней_гауги As Integer 'номер_под_панели
-        Dim пробел_под_номера_выше As Integer
         Dim ширина_номера_гауги As Integer
         Dim Найденный_блок_гаугей_ниже As Boolean
         строка = 1
-        пробел_под_номера_выше = -1
         номер_нижней_гауги = 0
         ширина_номера_гауги = 2
         file_reader = New System.IO.StreamReader(путь_к_panel & "\Panel.cfg", Win1251) 'открываем строку как чтение
@@ -1024,7 +1020,6 @@ Partial Public Class Form1
             Dim ПодчитанныйФайл_WIN00 As IO.StreamReader
             ПодчитанныйФайл_WIN00 = New System.IO.StreamReader(путь_к_panel & "\Panel.cfg", Win1251) 'открываем строку как чтение
             строка = 1
-            пробел_под_номера_выше = -1
             Найденный_блок_панели = False
             Найденный_блок_панели_Win00 = False
             While ПодчитанныйФайл_WIN00.Peek() <> -1 'проверяем на наличие знака прекращения (-1)

@@ -75,14 +75,12 @@ Partial Public Class Form2
         Имя_папки = simroot & "SimObjects\" & Имя_папки & "\"
         If System.IO.Directory.Exists(Имя_папки) Then
             Dim SDirektories() As String = System.IO.Directory.GetDirectories(Имя_папки)
-            Dim sLineArrayPanel(0 To 1500) As String
             For Each Папка In SDirektories
                 ' Aircraft whose path contains one of these four names are skipped entirely; InStr
                 ' matches anywhere in the full path.
                 If Not ((InStr(Папка, "BOB") <> 0) Or (InStr(Папка, "DG808S") <> 0) Or (InStr(Папка, "DH_Dash8_100") <> 0) _
                    Or (InStr(Папка, "PA28_180") <> 0)) Then
                     Dim SDirektoriesPanel() As String = System.IO.Directory.GetDirectories(Папка)
-                    Dim encoding As System.Text.Encoding = System.Text.Encoding.GetEncoding(1251)
                     For Each ПапкаПанелей In SDirektoriesPanel
                         ' A subfolder qualifies when its path has Panel or panel but no Panel_, so
                         ' Panel.1 passes and Panel_x does not.
@@ -230,9 +228,8 @@ Partial Public Class Form2
         li = 1
         Dim jj As Integer
         jj = -1
-        Dim block_str, int_Val As Integer
+        Dim block_str As Integer
         block_str = 0
-        int_Val = 0
         Dim strPanel As String
         Dim delstr As Boolean
 
