@@ -399,9 +399,9 @@ Partial Public Class Form1
     'процедура заполнения listview самолетами
     'делаем новый список
     Sub список_самолетов()
-        ' handle counts the rows added so far. It is both the ListView1 index and the Путь slot;
-        ' the visible number is handle + 1.
-        Dim handle As Integer = 0
+        ' номер_в_списке counts the rows added so far. It is both the ListView1 index and the Путь
+        ' slot; the visible number is номер_в_списке + 1.
+        Dim номер_в_списке As Integer = 0
         Dim Стринг As String
         Dim Лин_стринг As String
         Dim Файл_бегунок As IO.StreamReader
@@ -415,8 +415,8 @@ Partial Public Class Form1
             For Each Самолет In Директ
                 ' Aircraft folders whose path contains any of these four names are never listed.
                 If InStr(Самолет, "BOB") Or InStr(Самолет, "DG808S") Or InStr(Самолет, "DH_Dash8_100") Or InStr(Самолет, "PA28_180") Then Continue For
-                Dim Директ_along As String() = IO.Directory.GetDirectories(Самолет) 'Получаем массив из пути самолета
-                For Each s2 In Директ_along ' проверяем самолет на наличие кокпит панели в наличие, номер в списке пункт №...
+                Dim Директ_самолета As String() = IO.Directory.GetDirectories(Самолет) 'Получаем массив из пути самолета
+                For Each s2 In Директ_самолета ' проверяем самолет на наличие кокпит панели в наличие, номер в списке пункт №...
                     ' Starts at 1 for each panel folder, so a folder without Panel.cfg stays at 1.
                     Dim количество_строк_в_Panel_CFG As Integer = 1
                     ' Folders whose path contains "Panel_" are skipped. Of the rest, only those
@@ -440,7 +440,7 @@ Partial Public Class Form1
                             ' The counter starts at 1, so more than 4 means at least four lines
                             ' were read; near-empty Panel.cfg files are not listed.
                             If количество_строк_в_Panel_CFG > 4 Then    'пропускаем пустые файлы Panel.cfg
-                                ListView1.Items.Add(CStr(handle + 1))
+                                ListView1.Items.Add(CStr(номер_в_списке + 1))
                                 ' Folders named like "panel.xxx" are shown with their suffix. Mid
                                 ' from Len(Самолет) + 8 skips the backslash and the six characters
                                 ' "Panel.", so "...\C172\panel.vfr" becomes "C172 (vfr)". The
@@ -450,18 +450,18 @@ Partial Public Class Form1
                                 Else
                                     Стринг = Mid(Самолет, Len(airplanepath) + 1)
                                 End If
-                                Путь(handle) = s2 'запоминаем пути к первоначальным панелям
-                                ListView1.Items(handle).SubItems.Add(Стринг) ' заносим название в колонку ВС
+                                Путь(номер_в_списке) = s2 'запоминаем пути к первоначальным панелям
+                                ListView1.Items(номер_в_списке).SubItems.Add(Стринг) ' заносим название в колонку ВС
                                 If есть_индикатор_РУД Then 'пишем что установлен в третью колонку
                                     ' Image 0 is the only image loaded into ImageList1 by the
                                     ' designer.
-                                    ListView1.Items(handle).ImageIndex = 0 ' добавляем иконку на ред панель
-                                    ListView1.Items(handle).SubItems.Add("Установлен")
+                                    ListView1.Items(номер_в_списке).ImageIndex = 0 ' добавляем иконку на ред панель
+                                    ListView1.Items(номер_в_списке).SubItems.Add("Установлен")
                                     есть_индикатор_РУД = False
                                 Else
-                                    ListView1.Items(handle).SubItems.Add("")
+                                    ListView1.Items(номер_в_списке).SubItems.Add("")
                                 End If
-                                handle = handle + 1
+                                номер_в_списке = номер_в_списке + 1
                             End If
                         End If
                     End If
@@ -556,13 +556,11 @@ Partial Public Class Form1
         Dim Win1251 As System.Text.Encoding = System.Text.Encoding.GetEncoding(1251)
         Dim Файл_без_удаляемого_блока As System.IO.StreamWriter 'новый файл писатель ниже без блока Индикатора РУД
         Dim Номер_под_панели As Integer 'номер_под_панели
-        Dim Пробел_под_номер_панели As Integer
         Dim пробел_под_номер_выше As Integer
-        Dim Победитель As String
+        Dim Пробел_под_номер_панели As String
         file_reader = New System.IO.StreamReader(путь_к_panel & "\Panel.cfg", Win1251) 'открываем строку как чтение
         строка = 1
         пробел_под_номер_выше = -1
-        Пробел_под_номер_панели = 0
         Номер_под_панели = 0
         While file_reader.Peek() <> -1 'проверяем на наличие знака прекращения (-1)
             WindowN(строка) = file_reader.ReadLine() 'считываем строку и запоминаем ее
@@ -586,11 +584,11 @@ Partial Public Class Form1
                     ' numbers and LTrim removes it: Str(5) gives " 5", which becomes "05". Larger
                     ' numbers are assigned directly and converted to text.
                     If Номер_под_панели + пробел_под_номер_выше < 10 Then
-                        Победитель = "0" & LTrim(Str(Номер_под_панели + пробел_под_номер_выше))
+                        Пробел_под_номер_панели = "0" & LTrim(Str(Номер_под_панели + пробел_под_номер_выше))
                     Else
-                        Победитель = Номер_под_панели + пробел_под_номер_выше
+                        Пробел_под_номер_панели = Номер_под_панели + пробел_под_номер_выше
                     End If
-                    WindowN(строка) = WindowN(строка).Insert(6, Победитель)
+                    WindowN(строка) = WindowN(строка).Insert(6, Пробел_под_номер_панели)
                     пробел_под_номер_выше = пробел_под_номер_выше + 1
                 End If
             End If
@@ -611,11 +609,11 @@ Partial Public Class Form1
                     Номер_под_панели = CInt(Mid(WindowN(строка), 8, 2))
                     WindowN(строка) = WindowN(строка).Remove(7, 2)
                     If Номер_под_панели - 1 < 10 Then
-                        Победитель = "0" & LTrim(Str(Номер_под_панели - 1))
+                        Пробел_под_номер_панели = "0" & LTrim(Str(Номер_под_панели - 1))
                     Else
-                        Победитель = Номер_под_панели - 1
+                        Пробел_под_номер_панели = Номер_под_панели - 1
                     End If
-                    WindowN(строка) = WindowN(строка).Insert(7, Победитель)
+                    WindowN(строка) = WindowN(строка).Insert(7, Пробел_под_номер_панели)
                     пробел_под_номер_выше = пробел_под_номер_выше + 1
                 End If
             End If

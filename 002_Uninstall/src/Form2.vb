@@ -26,9 +26,9 @@ Partial Public Class Form2
         F1.Hide() 'спрятали Form1
         Button1.Hide() 'спрятали кнопку "Готово"
 
-        Dim MSSIMSettings As String = "Software\Microsoft\Windows\CurrentVersion\Uninstall\THROTTLEINDICATOR"
+        Dim UninstallKey As String = "Software\Microsoft\Windows\CurrentVersion\Uninstall\THROTTLEINDICATOR"
         ' Passing False means a missing key is ignored instead of raising an exception.
-        My.Computer.Registry.LocalMachine.DeleteSubKey(MSSIMSettings, False) 'Удаляем ветку в реестре
+        My.Computer.Registry.LocalMachine.DeleteSubKey(UninstallKey, False) 'Удаляем ветку в реестре
         ProgressBar1.PerformStep() 'увеличиваем шкалу
         'ярлык с рабочего стола
         Dim Desktop As String = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
